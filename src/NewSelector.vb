@@ -34,9 +34,9 @@ Public Class NewSelector
             Exit Sub
         End If
 
-        ' A return code of 1 means a row with this SelectorName already exists in the domain's
+        ' A return code of 1 means a row with this SELECTORNAME already exists in the domain's
         ' configuration; any other code is taken to mean the name is free.
-        l_returnCode = ValueTable_SetRowByPropValue("SelectorName", txtSelectorName.Text, l_valueTableHandle)
+        l_returnCode = ValueTable_SetRowByPropValue("SELECTORNAME", txtSelectorName.Text, l_valueTableHandle)
         If (l_returnCode = 1) Then
             MsgBox("That selector already exists: please choose a different name.")
             Exit Sub

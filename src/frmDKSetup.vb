@@ -425,6 +425,9 @@ Public Class frmDKSetup
             ValueTable.ValueTable_AddRow(hTable)
             err = ValueTable.ValueTable_SetStringProperty("SELECTORNAME", frmNewSelector.txtSelectorName.Text, hTable)
             err = ValueTable.ValueTable_SetStringProperty("TYPE", "Selector", hTable)
+            err = ValueTable.ValueTable_Save(hTable)
+            err = ValueTable.ValueTable_Close(hTable)
+            err = ValueTable.ValueTable_Free(hTable)
 
             ' Selecting the new item raises SelectedIndexChanged, which loads its settings before
             ' cmdUpdate writes the DNS-TXT value for it.
