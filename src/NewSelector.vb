@@ -39,6 +39,8 @@ Public Class NewSelector
         l_returnCode = ValueTable_SetRowByPropValue("SELECTORNAME", txtSelectorName.Text, l_valueTableHandle)
         If (l_returnCode = 1) Then
             MsgBox("That selector already exists: please choose a different name.")
+            l_returnCode = ValueTable_Close(l_valueTableHandle)
+            l_returnCode = ValueTable_Free(l_valueTableHandle)
             Exit Sub
         End If
 

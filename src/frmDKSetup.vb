@@ -155,6 +155,8 @@ Public Class frmDKSetup
         ' Without an Options row nothing below runs, so the selector list stays empty.
         err = ValueTable.ValueTable_SetRowByPropValue("TYPE", "Options", hTable)
         If err <> 1 Then
+            err = ValueTable.ValueTable_Close(hTable)
+            err = ValueTable.ValueTable_Free(hTable)
             Return
         End If
 
@@ -322,6 +324,7 @@ Public Class frmDKSetup
                 myFont = New Font(e.Font, FontStyle.Bold)
             End If
             e.Graphics.DrawString(lstSelectors.Items(e.Index).ToString(), myFont, myBrush, e.Bounds, StringFormat.GenericDefault)
+            If myFont IsNot e.Font Then myFont.Dispose()
         End If
 
     End Sub
@@ -521,7 +524,7 @@ Public Class frmDKSetup
 
             selectorString = res
             err = ValueTable.ValueTable_SetRowByPropValue("SELECTORNAME", lstSelectors.SelectedItem, hTable)
-            err = ValueTable.ValueTable_SetStringProperty("DNS-TXT", selectorString, hTable)
+            If err = 1 Then err = ValueTable.ValueTable_SetStringProperty("DNS-TXT", selectorString, hTable)
 
             ' The hidden checkbox decides whether saving also makes this selector active.
             If chkActiveSelector.Checked Then
@@ -589,7 +592,7 @@ Public Class frmDKSetup
                     Return
                 End If
                 err = ValueTable.ValueTable_SetRowByPropValue("SELECTORNAME", lstSelectors.SelectedItem, hTable)
-                err = ValueTable.ValueTable_DeleteRow(hTable)
+                If err = 1 Then err = ValueTable.ValueTable_DeleteRow(hTable)
                 err = ValueTable.ValueTable_Save(hTable)
 
                 err = ValueTable.ValueTable_Close(hTable)
