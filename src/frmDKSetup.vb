@@ -166,7 +166,7 @@ Public Class frmDKSetup
         err = ValueTable.ValueTable_GetStringProperty("HASHALGORITHM", res, False, hTable)
         ' An empty stored value keeps the rsa-sha256 default chosen in Load.
         If res.Length > 0 Then
-            lstEncryptAlgorithm.SelectedItem = CType(res, String)
+            lstEncryptAlgorithm.SelectedItem = res
         End If
 
         err = ValueTable.ValueTable_GetStringProperty("HEADERCANONICALIZATION", res, False, hTable)
@@ -222,14 +222,13 @@ Public Class frmDKSetup
         ValueTable.ValueTable_SetRowByPropValue("SELECTORNAME", selector, hTable)
         err = ValueTable.ValueTable_GetStringProperty("DNS-TXT", res, False, hTable)
 
-        Dim restxt As String = res
-        ParseSelectorString(restxt)
+        ParseSelectorString(res)
         ' cmdUpdate never stores p=, so the public key is normally read again from the key file
         ' with openssl. "v=DKIM1; t=y; " becomes "v=DKIM1; t=y; p=<key>;".
-        If Not restxt.Contains("; p=") Then
-            restxt = restxt & "p=" & GetPublicKey(selector) & ";"
+        If Not res.Contains("; p=") Then
+            res = res & "p=" & GetPublicKey(selector) & ";"
         End If
-        txtOutput.Text = restxt
+        txtOutput.Text = res
 
     End Sub
 
