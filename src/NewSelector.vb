@@ -25,9 +25,6 @@ Public Class NewSelector
         End If
 
 
-        Dim l_append As String
-        l_append = ""
-
         l_returnCode = ValueTable_OpenConfigFile(frmDKSetup.GetConfigFileName(frmDKSetup.g_currentDomain), l_valueTableHandle)
         If (l_returnCode <> 1) Then
             MsgBox("Error opening option value table.")

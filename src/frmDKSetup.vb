@@ -414,7 +414,6 @@ Public Class frmDKSetup
             g_publicKey = GetPublicKey(frmNewSelector.txtSelectorName.Text)
             g_keySize = CType(frmNewSelector.optKeySize.SelectedItem, String)
 
-            Dim res As String = ""
             Dim hTable As Long
             Dim err As Long
 
@@ -566,8 +565,6 @@ Public Class frmDKSetup
 
         If Me.lstSelectors.SelectedItems.Count > 0 Then
 
-            Dim opt As New MailEnable.Administration.SystemOption
-
             If MsgBox("Are you sure you want to delete this selector?", MsgBoxStyle.YesNo, "Warning") = MsgBoxResult.Yes Then
 
                 Try
@@ -583,7 +580,6 @@ Public Class frmDKSetup
                     SetActiveSelector("")
                 End If
 
-                Dim res As String = ""
                 Dim err As Long
                 err = ValueTable.ValueTable_OpenConfigFile(GetConfigFileName(g_currentDomain), hTable)
                 If err <> 1 Then
