@@ -450,7 +450,7 @@ Public Class frmDKSetup
 
     Private Function GetPublicKey(ByVal selector As String) As String
         Dim publicKey As String
-        Dim tmp() As String
+        Dim lines() As String
         Dim res As String
         Dim p As New Process()
         Dim kf As String
@@ -476,11 +476,11 @@ Public Class frmDKSetup
         If publicKey.Length > 0 Then
             ' Drops the PEM BEGIN/END lines and all line breaks, leaving the base64 body as one
             ' line for the p= tag.
-            tmp = publicKey.Split(vbCr)
+            lines = publicKey.Split(vbCr)
             res = ""
-            For Each t As String In tmp
-                If Not t.Contains("-----BEGIN PUBLIC KEY-----") And Not t.Contains("-----END PUBLIC KEY-----") Then
-                    res = res & t.Replace(vbLf, "").Replace(vbCr, "")
+            For Each line As String In lines
+                If Not line.Contains("-----BEGIN PUBLIC KEY-----") And Not line.Contains("-----END PUBLIC KEY-----") Then
+                    res = res & line.Replace(vbLf, "").Replace(vbCr, "")
                 End If
             Next
             publicKey = res
